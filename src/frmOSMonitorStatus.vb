@@ -1,0 +1,58 @@
+Public Class frmOSMonitorStatus
+
+    Private Sub RichTextBox1_TextChanged(sender As System.Object, e As System.EventArgs)
+
+    End Sub
+
+    Public Sub display_general()
+        Dim sTemp, sOverallStatus As String
+        Dim i, j As Integer
+        ' -------------------------------------------------------------------------------------------
+        rtbOverallStatus.Clear()
+        i = myPerformance.monitor_count
+        j = myPerformance.monitor_highest_severity
+
+        ' Severity -1 to 2 maps to a word; any other value shows asterisks instead of failing.
+        Select Case myPerformance.monitor_highest_severity
+            Case -1
+                sTemp = "Unknown"
+            Case 0
+                sTemp = "Normal"
+            Case 1
+                sTemp = "Warning"
+            Case 2
+                sTemp = "Error"
+            Case Else
+                sTemp = "*******"
+        End Select
+
+        sOverallStatus = "Overview of monitoring stationname '" & StationInfo.StationCode & "'"
+        rtbOverallStatus.AppendText(sOverallStatus & vbNewLine & _
+        "ProfileName=" & myPerformance.ProfileName & " Version " & myPerformance.ProfileVersion & vbNewLine & _
+            i & " monitors, highest severity = " & sTemp)
+
+    End Sub
+
+    Private Sub frmOSMonitorStatus_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        Me.Text = cThisApp.strTitle & ", OS Monitor"
+        ' Shown once at load because the first tick only comes a minute later.
+        display_general()
+
+        display_monitors()
+
+        tmrEveryMinute.Enabled = True
+        ' 60000 ms is one minute between refreshes.
+        tmrEveryMinute.Interval = 60000
+        ' ---------------------------------------------------------------end load
+    End Sub
+
+    Private Sub SplitContainer1_Panel1_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles SplitContainer1.Panel1.Paint
+
+    End Sub
+
+    Private Sub tmrEveryMinute_Tick(sender As System.Object, e As System.EventArgs) Handles tmrEveryMinute.Tick
+        display_general()
+        display_monitors()
+
+    End Sub
+End Class
