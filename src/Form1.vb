@@ -289,6 +289,59 @@ Public Class Form1
         CircuitCheck()
     End Sub
 
+    ''' <summary>
+    ''' The minute schedule: OS monitors, fan minutes, charging schedule, the remote command, and
+    ''' each TimeTo countdown, which is loaded again from its Every value when it reaches 0.
+    ''' </summary>
+    Private Sub tmrEveryMinute_Tick(sender As Object, e As EventArgs)
+        Dim strSeverity() As String = {"I", "W", "E"}
+
+        Scheduler.Minute += 1
+        myPerformance.do_monitor(Scheduler.Minute)
+        myPerformance.Tick()
+        If myPerformance.monitor_StateChanged Then
+            For i As Integer = 1 To myPerformance.monitor_count
+                If myPerformance.monitor_statechanged(i) Then
+                    ModLogging.Log(myPerformance.monitor_status_text(i), "Monitor", strSeverity(myPerformance.monitor_severity(i)))
+                End If
+            Next
+        End If
+
+        If blnFanIsOn Then intFanOnMinutes += 1
+
+        If Not cThisApp.blnLite Then ModCharging.ScheduledCheck()
+
+        WebGetCommand()
+
+        With Scheduler
+            .TimeToSendMail -= 1
+            If .TimeToSendMail <= 0 Then
+                .TimeToSendMail = .SendMailEvery
+                do_sendmail()
+            End If
+            .TimeToWebLogger -= 1
+            If .TimeToWebLogger <= 0 Then
+                .TimeToWebLogger = .WebLoggerEvery
+                For i As Integer = If(cThisApp.blnLite, 3, 0) To 4
+                    ModLogging.Log(get_switch_settings(i), "Switch", get_switch_severity(i))
+                Next
+                For i As Integer = 0 To 1
+                    ModLogging.Log(get_meter_values(i), "Meter", get_meter_severity(i))
+                Next
+            End If
+            .TimeToSendInfo -= 1
+            If .TimeToSendInfo <= 0 Then
+                .TimeToSendInfo = .SendInfoEvery
+                WebSendInfo()
+            End If
+            .CheckForUpdate -= 1
+            If .CheckForUpdate <= 0 Then
+                .CheckForUpdate = .CheckForUpdateEvery
+                check4update(False)
+            End If
+        End With
+    End Sub
+
     Private Sub TimezoneInfoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TimezoneInfoToolStripMenuItem.Click
         MsgBox("Name " & Name_Timezone() & vbCrLf & "DST " & CStr(Is_DST()) & vbCrLf & "UTC offset(seconds): " & CStr(UTC_Offset_seconds()), MsgBoxStyle.Information, "Timezone information")
     End Sub

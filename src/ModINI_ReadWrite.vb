@@ -189,6 +189,7 @@ Module ModINI_ReadWrite
         myIniFile.WriteString(section, "Password", EnCrypt(Email.Password, "ENCRYPTION_KEY_PLACEHOLDER"))
         myIniFile.WriteString(section, "To", Email.AddressTo)
         myIniFile.WriteString(section, "Cc", Email.AddressCc)
+        myIniFile.WriteString(section, "SubjectPrefix", Email.SubjectPrefix)
         myIniFile.WriteInteger(section, "SendEveryMinutes", Scheduler.SendMailEvery)
 
         section = "StationInfo"  'Read into weblogging program

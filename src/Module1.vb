@@ -1046,7 +1046,7 @@ Module Module1
         '7b) log operating system
         Log("App " & cThisApp.strTitle & " started.", "Program", "I")
 
-        Log(" OS : " & GetOS(), "Program", "I")
+        Log(" OS : " & GetOSName(), "Program", "I")
 
         If Not cThisApp.blnLite Then Log("Battery charging : " & get_charging_schedule(), "Program", "I")
 

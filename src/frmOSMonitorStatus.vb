@@ -33,6 +33,16 @@ Public Class frmOSMonitorStatus
 
     End Sub
 
+    ''' <summary>
+    ''' One line per monitor, 1 to monitor_count, in the lower box.
+    ''' </summary>
+    Public Sub display_monitors()
+        rtbMonitorStatus.Clear()
+        For i As Integer = 1 To myPerformance.monitor_count
+            rtbMonitorStatus.AppendText(myPerformance.monitor_status_text(i) & vbNewLine)
+        Next
+    End Sub
+
     Private Sub frmOSMonitorStatus_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.Text = cThisApp.strTitle & ", OS Monitor"
         ' Shown once at load because the first tick only comes a minute later.

@@ -97,7 +97,7 @@ Module mod_MonitorParams
             strMonitor_CLI = "MONITOR SET NAME=" & myPerformance.ProfileName
             strMonitor_CLI = strMonitor_CLI & " VERSION=" & myPerformance.ProfileVersion
             For i = 1 To intMonitorCount
-                strMonitor_CLI = strMonitor_CLI & vbNewLine & myPerformance.get_monitor_CLI(i)
+                strMonitor_CLI = strMonitor_CLI & vbNewLine & myPerformance.monitor_CLI(i)
             Next
             ' This StreamWriter constructor overwrites the whole file.
             Using writer As StreamWriter = New StreamWriter(strFilePath)

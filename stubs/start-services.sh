@@ -1,0 +1,17 @@
+#!/usr/bin/env bash
+# Starts the stand-in servers on localhost unless they already run: the web logger (https :443,
+# http :80) and Debian's aiosmtpd as the SMTP server (:25). Their output goes to the folder $1.
+set -e
+here=$(cd "$(dirname "$0")" && pwd)
+logs=${1:-/tmp}
+listening() { ss -ltn "sport = :$1" | grep -q LISTEN; }
+bash "$here/weblogger/setup.sh" >/dev/null
+if ! listening 443; then
+    nohup python3 "$here/weblogger/weblogger.py" >"$logs/weblogger.log" 2>&1 &
+fi
+if ! listening 25; then
+    nohup /usr/bin/python3 -u -m aiosmtpd -n -l localhost:25 >"$logs/smtp.log" 2>&1 &
+fi
+for port in 443 80 25; do
+    for i in $(seq 50); do listening $port && break; sleep 0.1; done
+done
