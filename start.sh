@@ -7,7 +7,7 @@ out=$top/src/bin/Debug/net48
 dotnet build "$top/src/K8055RC.vbproj" -nologo -v q
 [ -f "$out/K8055RC.ini" ] || cp "$top/stubs/K8055RC.ini" "$out/"
 [ -f "$out/k8055.state" ] || cp "$top/stubs/k8055/k8055.state" "$out/"
-bash "$top/stubs/start-services.sh" "$out"
+bash "$top/stubs/start-services.sh"
 cd "$out"
 export PATH="$top/stubs/bin:$PATH" MONO_IOMAP=all K8055_STATE="$out/k8055.state"
 if [ -n "$DISPLAY" ]; then exec mono K8055RC.exe; else exec xvfb-run -a mono K8055RC.exe; fi

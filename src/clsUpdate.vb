@@ -627,7 +627,7 @@ Public Class clsUpdate
 
     Public Sub Process()
         c_AppInfo.AppName = System.IO.Path.GetFileNameWithoutExtension(c_FullAppPath)
-        c_AppInfo.AppFolder = c_FullAppPath.Substring(0, c_FullAppPath.LastIndexOf("\"))
+        c_AppInfo.AppFolder = System.IO.Path.GetDirectoryName(c_FullAppPath)
         c_AppInfo.InstallPath = c_AppInfo.AppFolder
 
         If Not c_blnSanityCheck Then Exit Sub

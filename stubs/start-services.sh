@@ -1,9 +1,11 @@
 #!/usr/bin/env bash
 # Starts the stand-in servers on localhost unless they already run: the web logger (https :443,
-# http :80) and Debian's aiosmtpd as the SMTP server (:25). Their output goes to the folder $1.
+# http :80) and Debian's aiosmtpd as the SMTP server (:25). Their output goes to stubs/run/:
+# weblogger.log, and smtp.log with every mail that the SMTP stand-in receives.
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
-logs=${1:-/tmp}
+logs=$here/run
+mkdir -p "$logs"
 listening() { ss -ltn "sport = :$1" | grep -q LISTEN; }
 bash "$here/weblogger/setup.sh" >/dev/null
 if ! listening 443; then

@@ -38,13 +38,6 @@ if ! cmp -s ca.pem "$trusted"; then
 fi
 
 if ! cmp -s ca.pem .mono-synced-ca.pem; then
-    if ! command -v cert-sync >/dev/null; then
-        echo "cert-sync missing; waiting for mono install (/tmp/apt.log)"
-        for _ in $(seq 300); do
-            [ -f /tmp/apt.log ] && [ "$(tail -n 1 /tmp/apt.log)" = done ] && break
-            sleep 2
-        done
-    fi
     if command -v cert-sync >/dev/null; then
         echo "syncing trust store into Mono"
         cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
