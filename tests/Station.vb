@@ -48,6 +48,7 @@ Module Station
         File.WriteAllText(StateFile, Cards)
         cThisApp.AppStarted = Date.Now
         AlarmStatus = New Alarm_Struct With {.Description = "No active alarm."}
+        Charging_init()
         InternetStatus.blnAllowed = True
         AppEnvironment.strHostWebLogger = "localhost"
         AppEnvironment.K8055_CardIDs = "0;1"
