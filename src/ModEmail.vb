@@ -14,7 +14,10 @@ Module ModEmail
         Try
             Using msg As New MailMessage(strFrom, strTo, strSubject, strBody)
                 If strCc <> "" Then msg.CC.Add(strCc)
-                If strAttachment <> "" AndAlso File.Exists(strAttachment) Then msg.Attachments.Add(New Attachment(strAttachment))
+                ' A copy in memory, so the log file stays free for the entries written meanwhile.
+                If strAttachment <> "" AndAlso File.Exists(strAttachment) Then
+                    msg.Attachments.Add(New Attachment(New MemoryStream(File.ReadAllBytes(strAttachment)), Path.GetFileName(strAttachment)))
+                End If
                 Using smtp As New SmtpClient(strSMTP)
                     smtp.Credentials = New NetworkCredential(strUsername, strPassword)
                     smtp.Send(msg)

@@ -52,9 +52,10 @@ Public Class CardTests
         Station.Reset()
         Dim f As Form1 = MainForm
         f.Button1.PerformClick()
+        Dim intLength As Integer = LogText().Length
         f.btnSwitch5.PerformClick()
         Assert.False(SwitchedCircuit(4).IsClosed)
-        Assert.DoesNotContain("switch Transponder pressed", LogText())
+        Assert.Equal(intLength, LogText().Length)
     End Sub
 
     <Fact>

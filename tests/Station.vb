@@ -18,6 +18,14 @@ Module Station
     Public Const Cards As String = "0 00000000 10000 128 51 0 0" & vbLf & "1 00000000 00000 0 0 0 0" & vbLf
     Private blnStarted As Boolean
 
+    ''' <summary>
+    ''' A monitor profile as the web logger brings it: an uptime that stays normal and a missing
+    ''' process that is an error.
+    ''' </summary>
+    Public ReadOnly Profile As String = String.Join(vbLf, {"MONITOR STOP", "MONITOR CLEAR", "MONITOR SET NAME=Station VERSION=7",
+        "MONITOR ADD APPUPTIME NAME=App%uptime INSTANCE=app WARNING=100000 ERROR=200000 INTERVAL=1 REPEATCOUNT=1",
+        "MONITOR ADD PROCESS NAME=Modem INSTANCE=nosuchprocess WARNING=-1 ERROR=1 INTERVAL=1 REPEATCOUNT=1", "MONITOR START"})
+
     Public ReadOnly Property MainForm As Form1
         Get
             Return K8055_RC.My.MyProject.Forms.Form1
@@ -67,6 +75,55 @@ Module Station
     Public Sub Tick(ByVal t As Timer)
         GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t, {EventArgs.Empty})
     End Sub
+
+    ''' <summary>
+    ''' Runs the action and answers the caption and text of the message box that it shows, which
+    ''' is then closed; Nothing when it shows none.
+    ''' </summary>
+    Public Function MessageOf(ByVal action As Action) As String
+        Dim strShown As String = Nothing
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If frm.GetType().Name = "MessageBoxForm" Then
+                                       strShown = frm.Text & ": " & CStr(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm))
+                                       frm.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+        End Try
+        Return strShown
+    End Function
+
+    ''' <summary>
+    ''' Runs the action with a program of the given name first on PATH, which records its
+    ''' arguments; answers them.
+    ''' </summary>
+    Public Function ArgumentsTo(ByVal strProgram As String, ByVal action As Action) As String
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "k8055rc-tests-bin")
+        Dim strRecord As String = Path.Combine(strFolder, strProgram & ".args")
+        Directory.CreateDirectory(strFolder)
+        File.Delete(strRecord)
+        File.WriteAllText(Path.Combine(strFolder, strProgram), "#!/bin/sh" & vbLf & "echo ""$*"" > '" & strRecord & ".tmp' && mv '" & strRecord & ".tmp' '" & strRecord & "'" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(strFolder, strProgram)).WaitForExit()
+        Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", strFolder & ":" & strPath)
+        Try
+            action()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", strPath)
+        End Try
+        For i As Integer = 1 To 50
+            If File.Exists(strRecord) Then Return File.ReadAllText(strRecord).Trim()
+            Threading.Thread.Sleep(100)
+        Next
+        Return Nothing
+    End Function
 
     Public Function State() As String()
         Return File.ReadAllLines(StateFile)
