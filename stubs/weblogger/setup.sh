@@ -2,7 +2,7 @@
 # Stand-in for the station's web logger server (a server that commands other
 # machines, which is not rebuilt here): makes a local test CA and a "localhost"
 # server certificate in certs/, and adds the CA to the system and Mono trust
-# stores. Idempotent; does nothing when all is already in place. Run as root.
+# stores. Idempotent. Run as root.
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 certs=$here/certs
@@ -36,14 +36,10 @@ if ! cmp -s ca.pem "$trusted"; then
     cp ca.pem "$trusted"
     update-ca-certificates
 fi
-
-if ! cmp -s ca.pem .mono-synced-ca.pem; then
-    if command -v cert-sync >/dev/null; then
-        echo "syncing trust store into Mono"
-        cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
-        cp ca.pem .mono-synced-ca.pem
-    else
-        echo "WARNING: cert-sync not found (install ca-certificates-mono); Mono will not trust the CA" >&2
-    fi
+# Mono keeps a store of its own; syncing it is quick, so it is done every time.
+if command -v cert-sync >/dev/null; then
+    cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
+else
+    echo "WARNING: cert-sync not found (install ca-certificates-mono); Mono will not trust the CA" >&2
 fi
 echo "certificates ready in $certs"
