@@ -312,45 +312,37 @@ Namespace Microsoft.VisualBasic.PowerPacks
             End Set
         End Property
 
-        Protected ReadOnly Property Bounds As Rectangle
-            Get
-                Return c_bounds
-            End Get
-        End Property
+        Protected MustOverride Sub AddOutline(ByVal path As GraphicsPath, ByVal bounds As Rectangle)
 
-        Protected Function MakeFill() As Brush
-            If c_fillStyle = FillStyle.Solid Then Return New SolidBrush(c_fillColor)
-            Return Nothing
-        End Function
+        ' Filled with FillColor when FillStyle is Solid, then the border.
+        Friend Overrides Sub Draw(g As Graphics)
+            Using path As New GraphicsPath
+                AddOutline(path, c_bounds)
+                If c_fillStyle = FillStyle.Solid Then
+                    Using b As New SolidBrush(c_fillColor)
+                        g.FillPath(b, path)
+                    End Using
+                End If
+                Using p As Pen = MakePen()
+                    g.DrawPath(p, path)
+                End Using
+            End Using
+        End Sub
     End Class
 
     Public Class RectangleShape
         Inherits SimpleShape
 
-        Friend Overrides Sub Draw(g As Graphics)
-            Dim b As Brush = MakeFill()
-            If b IsNot Nothing Then
-                g.FillRectangle(b, Bounds)
-                b.Dispose()
-            End If
-            Using p As Pen = MakePen()
-                g.DrawRectangle(p, Bounds)
-            End Using
+        Protected Overrides Sub AddOutline(ByVal path As GraphicsPath, ByVal bounds As Rectangle)
+            path.AddRectangle(bounds)
         End Sub
     End Class
 
     Public Class OvalShape
         Inherits SimpleShape
 
-        Friend Overrides Sub Draw(g As Graphics)
-            Dim b As Brush = MakeFill()
-            If b IsNot Nothing Then
-                g.FillEllipse(b, Bounds)
-                b.Dispose()
-            End If
-            Using p As Pen = MakePen()
-                g.DrawEllipse(p, Bounds)
-            End Using
+        Protected Overrides Sub AddOutline(ByVal path As GraphicsPath, ByVal bounds As Rectangle)
+            path.AddEllipse(bounds)
         End Sub
     End Class
 
