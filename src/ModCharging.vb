@@ -100,7 +100,7 @@ Module ModCharging
                     ChargingBatt = 1
                 End If
             Else
-                If intTime >= intEind And intTime < intStart Then
+                If intTime >= intStart Or intTime < intEind Then
                     ChargingBatt = 1
                 End If
             End If
@@ -115,7 +115,7 @@ Module ModCharging
                     ChargingBatt = 2
                 End If
             Else
-                If intTime >= intEind And intTime < intStart Then
+                If intTime >= intStart Or intTime < intEind Then
                     ChargingBatt = 2
                 End If
             End If
