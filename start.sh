@@ -10,6 +10,7 @@ dotnet build "$top/src/K8055RC.vbproj" -nologo -v q
 bash "$top/stubs/start-services.sh"
 cd "$out"
 export PATH="$top/stubs/bin:$PATH" MONO_IOMAP=all K8055_STATE="$out/k8055.state"
-# Other sites (the update check) through the web logger stand-in's proxy.
-export http_proxy=http://localhost:80 no_proxy=localhost
+# The update site is the web logger stand-in's https downloads; the update check's internet test
+# (another site) goes through the stand-in's proxy.
+export VELSAVIO_DOWNLOAD=https://localhost/downloads http_proxy=http://localhost:80 no_proxy=localhost
 if [ -n "$DISPLAY" ]; then exec mono K8055RC.exe; else exec xvfb-run -a mono K8055RC.exe; fi

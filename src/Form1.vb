@@ -248,9 +248,9 @@ Public Class Form1
 
     Private Sub OpenSettingsFolderToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpenSettingsFolderToolStripMenuItem.Click
         Try
-            Process.Start("explorer.exe", cThisApp.strLogfileFolder)
+            Process.Start("explorer.exe", cThisApp.strSettingsFolder)
         Catch ex As Exception
-            MsgBox("Can not open the logfile folder : " & cThisApp.strLogfileFolder & vbCrLf & ex.Message, MsgBoxStyle.Critical, cThisApp.strTitle & " , Error")
+            MsgBox("Can not open the settings folder : " & cThisApp.strSettingsFolder & vbCrLf & ex.Message, MsgBoxStyle.Critical, cThisApp.strTitle & " , Error")
         End Try
     End Sub
 

@@ -698,14 +698,14 @@ Module Module1
         ElseIf strDLURLOSMMapTool <> "" Then
             clsUpdate_.DownloadURL = strDLURLOSMMapTool
         Else
-            clsUpdate_.DownloadURL = "http://www.velsavio.example/downloads"
+            clsUpdate_.DownloadURL = "https://www.velsavio.example/downloads"
         End If
 
         clsUpdate_.Process()
 
     End Sub
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Returns the folder for the INI and log files. Normally this is the program folder; when the
@@ -1801,9 +1801,12 @@ Module Module1
 
                 'This is the function that will switch the digital switch on, setting the output
                 myK8055.DigitalSet(.DigOutChannel)
-                ' In this routine a DOSS switch is closed with its DOSS output cleared, not
-                ' pulsed; the 500 ms pulse is given when opening.
-                If .DOSS Then myK8055.DigitalClear(.DigOutChannelDOSS)
+                ' As in DoSwitch, closing a DOSS switch pulses its DOSS output for DOSS_DELAY ms.
+                If .DOSS Then
+                    myK8055.DigitalSet(.DigOutChannelDOSS)
+                    Sleep(DOSS_DELAY)
+                    myK8055.DigitalClear(.DigOutChannelDOSS)
+                End If
                 ' A feedback channel of 0 is read here, while CheckSwitch reads only channels
                 ' above 0. With -1 there is no feedback and blnSwitchGood keeps its previous
                 ' value.
@@ -1820,11 +1823,7 @@ Module Module1
 
                 'This is the function that will switch the digital switch off, clearing the output
                 myK8055.DigitalClear(.DigOutChannel)
-                If .DOSS Then
-                    myK8055.DigitalSet(.DigOutChannelDOSS)
-                    Sleep(DOSS_DELAY)
-                    myK8055.DigitalClear(.DigOutChannelDOSS)
-                End If
+                If .DOSS Then myK8055.DigitalClear(.DigOutChannelDOSS)
                 If .DigInChannel >= 0 Then
                     If myK8055.DigitalGet(.DigInChannel) Then
                         .blnSwitchGood = False

@@ -19,51 +19,51 @@ Public Class clsK8055
      (ByVal Channel As Integer) As Integer
 
     Private Declare Sub ReadAllAnalog Lib "k8055d.dll" _
-    (ByVal Data1 As Long, ByVal Data2 As Long)
+    (ByVal Data1 As Integer, ByVal Data2 As Integer)
 
     Private Declare Sub OutputAnalogChannel Lib "k8055d.dll" _
-    (ByVal Channel As Long, ByVal Data As Long)
+    (ByVal Channel As Integer, ByVal Data As Integer)
 
     Private Declare Sub OutputAllAnalog Lib "k8055d.dll" _
-    (ByVal Data1 As Long, ByVal Data2 As Long)
+    (ByVal Data1 As Integer, ByVal Data2 As Integer)
 
     Private Declare Sub ClearAnalogChannel Lib "k8055d.dll" _
-    (ByVal Channel As Long)
+    (ByVal Channel As Integer)
 
     Private Declare Sub SetAllAnalog Lib "k8055d.dll" ()
 
     Private Declare Sub ClearAllAnalog Lib "k8055d.dll" ()
 
     Private Declare Sub SetAnalogChannel Lib "k8055d.dll" _
-    (ByVal Channel As Long)
+    (ByVal Channel As Integer)
 
     Private Declare Sub WriteAllDigital Lib "k8055d.dll" _
-    (ByVal Data As Long)
+    (ByVal Data As Integer)
 
     Private Declare Sub ClearDigitalChannel Lib "k8055d.dll" _
-    (ByVal Channel As Long)
+    (ByVal Channel As Integer)
 
     Private Declare Sub ClearAllDigital Lib "k8055d.dll" ()
 
 
     Private Declare Sub SetDigitalChannel Lib "k8055d.dll" _
-    (ByVal Channel As Long)
+    (ByVal Channel As Integer)
 
     Private Declare Sub SetAllDigital Lib "k8055d.dll" ()
 
     Private Declare Function ReadDigitalChannel Lib "k8055d.dll" _
-   (ByVal Channel As Long) As Boolean
+   (ByVal Channel As Integer) As Boolean
 
-    Private Declare Function ReadAllDigital Lib "k8055d.dll" () As Long
+    Private Declare Function ReadAllDigital Lib "k8055d.dll" () As Integer
 
     Private Declare Function ReadCounter Lib "k8055d.dll" _
-    (ByVal CounterNr As Long) As Long
+    (ByVal CounterNr As Integer) As Integer
 
     Private Declare Sub ResetCounter Lib "k8055d.dll" _
-    (ByVal CounterNr As Long)
+    (ByVal CounterNr As Integer)
 
     Private Declare Sub SetCounterDebounceTime Lib "k8055d.dll" _
-    (ByVal CounterNr As Long, ByVal DebounceTime As Long)
+    (ByVal CounterNr As Integer, ByVal DebounceTime As Integer)
 
     ' Declare local variables
     Private c_intCardID As Integer ' The K8055 card that we are going to access
@@ -95,7 +95,7 @@ Public Class clsK8055
             CardID = c_intCardID
         End Get
         Set(ByVal intValue As Integer)
-            ' Any value is stored; Connect passes it unchanged to OpenDevice.
+            ' Any value is stored; Connect_Cards passes it unchanged to Connect and OpenDevice.
             c_intCardID = intValue
         End Set
     End Property
@@ -295,12 +295,11 @@ Public Class clsK8055
     End Function
     Public Function Connect(ByVal intCardID As Integer) As Boolean
         'Try and connect to the K8055 card.
-        'Currently uses a fixed device.
         Connect = False
 
         Dim Result As Integer
         'First select the card
-        Result = OpenDevice(c_intCardID)
+        Result = OpenDevice(intCardID)
 
         ' A result of 0 to 3 is taken as the address of the opened card; negative results are
         ' failures.
@@ -310,11 +309,11 @@ Public Class clsK8055
                 ' does not change NumErrors or HasErrors.
                 c_strErrorMsg = "Card " & Str(Result) & " connected"
             Case -1
-                c_strErrorMsg = "Card " & Str(c_intCardID) & " not found"
+                c_strErrorMsg = "Card " & Str(intCardID) & " not found"
             Case -2
                 ' Str adds a leading space to non-negative numbers, so character 2 is the digit:
                 ' card 2 gives "K8055E2.EXE".
-                c_strErrorMsg = "K8055E" & Mid(Str(c_intCardID), 2, 1) & ".EXE not found"
+                c_strErrorMsg = "K8055E" & Mid(Str(intCardID), 2, 1) & ".EXE not found"
             Case Else
                 c_strErrorMsg = "K8055 Unexpected result from OpenDevice : " & Result & "."
         End Select

@@ -21,8 +21,8 @@ Public Class clsMeter
         ovalShape1.Parent = ShapeContainer1
         ovalShape1.BorderColor = System.Drawing.Color.Blue
         ovalShape1.BorderWidth = 2
-        ovalShape1.Top = 100
-        ovalShape1.Left = 100
+        ovalShape1.Top = Y
+        ovalShape1.Left = X
         ovalShape1.Height = 100
         ovalShape1.Width = 300
 

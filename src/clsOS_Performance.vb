@@ -282,7 +282,7 @@ Public Class clsOS_Performance
         us1 = GetUptime("App")              'get uptime after down
         as2 = AppUptimeSeconds()            'get now actual uptime
         '
-        If us1 >= as2 Then
+        If as1 > 0 And us1 >= as2 Then
             appDownTime = tabs - as1    'Abs-now - Abs then
             '
         End If
@@ -293,7 +293,7 @@ Public Class clsOS_Performance
         as2 = SysUptimeSeconds()            'get now actual uptime
         ' Example: the last Tick stored Abstime 1000 and Uptime 5000, and now the uptime is 300 at
         ' time 2000. System downtime is 2000 - 1000 = 1000 seconds.
-        If us1 >= as2 Then
+        If as1 > 0 And us1 >= as2 Then
             sysdowntime = tabs - as1    'Abs-now - Abs then
         End If
 
@@ -418,8 +418,6 @@ Public Class clsOS_Performance
                             .occ_normal += 1
                             If .occ_normal >= .repeat_count Then
                                 .monitor_status = 0
-                            ElseIf .occ_warning + 1 >= .repeat_count Then
-                                .monitor_status = 1
                             End If
                         End If
                     Else ' warning > critical
@@ -439,8 +437,6 @@ Public Class clsOS_Performance
                             .occ_normal += 1
                             If .occ_normal >= .repeat_count Then
                                 .monitor_status = 0
-                            ElseIf .occ_warning + 1 >= .repeat_count Then
-                                .monitor_status = 1
                             End If
                         End If
 

@@ -298,7 +298,7 @@ Public Class clsUpdate
             'The local Setup options are 1) SILENT option and 2) UNINSTALL specific part
             'As of now this part is inhibitd since the old uninstaller does NOT work
             If Not .InstallPath = "" Then
-                c_LocalSetupOptions = "/VERYSILENT /DIR=" & .InstallPath
+                c_LocalSetupOptions = "/VERYSILENT /DIR=""" & .InstallPath & """"
             Else
                 c_LocalSetupOptions = "/VERYSILENT"
             End If
@@ -334,7 +334,7 @@ Public Class clsUpdate
             'The local Setup options are 1) SILENT option and 2) UNINSTALL specific part
             'As of now this part is inhibitd since the old uninstaller does NOT work
             If Not .InstallPath = "" Then
-                c_LocalSetupOptions = "/SILENT /DIR=" & .InstallPath
+                c_LocalSetupOptions = "/SILENT /DIR=""" & .InstallPath & """"
             Else
                 c_LocalSetupOptions = "/SILENT"
             End If
@@ -367,7 +367,6 @@ Public Class clsUpdate
     ''' <remarks>Assumes the Setup path, options are already set</remarks>
     Public Sub InstallApplication()
         If c_blnSanityCheck Then
-            c_LocalSetupOptions = "/SILENT /DIR=""" & c_AppInstallPath & """"
             ExecuteAndWait(c_LocalSetupPath, c_LocalSetupOptions)
         End If
     End Sub
@@ -424,6 +423,8 @@ Public Class clsUpdate
                 End With
                 proc.Start()
             Catch ex As Exception
+                c_blnSanityCheck = False
+                c_ErrorMessage = "Could not start process " & strProgramName & vbNewLine & "reason : " & ex.Message
             End Try
         End If
     End Sub
@@ -480,14 +481,16 @@ Public Class clsUpdate
                 If .ReleasedMinor > .InstalledMinor Then    ' diff on minor is acceptable 
                     strRetVal = False
                 ElseIf .ReleasedMinor = .InstalledMinor Then
-                    If .ReleasedRevision > .InstalledRevision Then    ' diff on minor is acceptable 
+                    If .ReleasedBuild > .InstalledBuild Then    ' diff on minor is acceptable 
                         strRetVal = False
-                    ElseIf .ReleasedRevision = .InstalledRevision Then
-                        If .ReleasedBuild > .InstalledBuild Then    ' diff on minor is acceptable 
+                    ElseIf .ReleasedBuild = .InstalledBuild Then
+                        If .ReleasedRevision > .InstalledRevision Then    ' diff on minor is acceptable 
                             strRetVal = False
                         Else
                             strRetVal = True
                         End If
+                    Else ' Installed build is higher
+                        strRetVal = True
                     End If
                 Else ' Installed minor is higher
                     strRetVal = True
@@ -626,10 +629,6 @@ Public Class clsUpdate
 
 
     Public Sub Process()
-        c_AppInfo.AppName = System.IO.Path.GetFileNameWithoutExtension(c_FullAppPath)
-        c_AppInfo.AppFolder = System.IO.Path.GetDirectoryName(c_FullAppPath)
-        c_AppInfo.InstallPath = c_AppInfo.AppFolder
-
         If Not c_blnSanityCheck Then Exit Sub
         'Assumes a valid app depotpath has been set
         'Start by checking the App we want to update
@@ -639,6 +638,9 @@ Public Class clsUpdate
             Exit Sub
         End If
 
+        c_AppInfo.AppName = System.IO.Path.GetFileNameWithoutExtension(c_FullAppPath)
+        c_AppInfo.AppFolder = System.IO.Path.GetDirectoryName(c_FullAppPath)
+        c_AppInfo.InstallPath = c_AppInfo.AppFolder
 
         GetVersionFromExe()
         If Not c_blnSanityCheck Then Exit Sub
@@ -675,7 +677,7 @@ Public Class clsUpdate
 
             UpdateINI()
             CopyURLToFile(c_strURL & "/installer.exe", c_FullInstallerPath, "10000")
-            If Not c_blnSanityCheck Then MsgBox("An error occurred: " & vbNewLine & c_ErrorMessage, , "Manual check for update")
+            If Not c_blnSanityCheck Then MsgBox("An error occurred: " & vbNewLine & c_ErrorMessage, , "Manual check for update") : Exit Sub
             ExecuteAndReturn(c_FullInstallerPath, c_FullAppPath)
             If Not c_blnSanityCheck Then MsgBox("An error occurred: " & vbNewLine & c_ErrorMessage, , "Manual check for update")
         End If
@@ -887,8 +889,8 @@ Public Class clsUpdate
         inifile = New IniFile(c_strUpdaterINIfile)
         strSection = "SETUP"
         Try
-            c_DefaultCheckInterval = inifile.GetString(strSection, "InstallPath", "1 week")
-            c_lngLastChecked = inifile.GetInteger(strSection, "UpdateURL", 4711)
+            c_DefaultCheckInterval = inifile.GetString(strSection, "CheckInterval", "1 week")
+            c_lngLastChecked = inifile.GetInteger(strSection, "LastChecked", 4711)
         Catch ex As Exception
             c_blnSanityCheck = False
             c_ErrorMessage = "failed in getIntervalSettings"

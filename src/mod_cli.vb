@@ -48,6 +48,9 @@ Module mod_cli
         Dim strProfileName As String
         Dim strProfileVersion As String
 
+        ' Words missing from a short line read as Nothing, so their switch is reported as invalid.
+        If UBound(strCLI) < 8 Then ReDim Preserve strCLI(8)
+
         Select Case strCLI(1)
 
             Case "STOP"
@@ -70,7 +73,15 @@ Module mod_cli
 
                 ' SET expects NAME= at word 2 and VERSION= at word 3.
                 strProfileName = getValue(strCLI(2), "NAME")
+                If blnCLI_Valid = False Then
+                    MsgBox(strProfileName, MsgBoxStyle.Critical, cThisApp.strTitle)
+                    Return False
+                End If
                 strProfileVersion = getValue(strCLI(3), "VERSION")
+                If blnCLI_Valid = False Then
+                    MsgBox(strProfileVersion, MsgBoxStyle.Critical, cThisApp.strTitle)
+                    Return False
+                End If
 
                 myPerformance.ProfileName = strProfileName
                 myPerformance.ProfileVersion = strProfileVersion
@@ -196,7 +207,7 @@ Module mod_cli
 
         End Select
 
-                ' Reached for every subcommand except a failed ADD switch.
+                ' Reached for every subcommand except a failed SET or ADD switch.
                 Return True
 
     End Function
@@ -214,9 +225,8 @@ Module mod_cli
 
         strResult = ""
         intPos = InStr(strAssign, strLeft & "=")
-        ' "NAME=" with nothing after it still passes this test and returns an empty value flagged
-        ' as valid.
-        If intPos > 0 And strAssign.Length > intPos Then
+        ' "NAME=" with nothing after it is invalid, as is a missing word (Nothing).
+        If intPos > 0 AndAlso strAssign.Length > intPos + strLeft.Length Then
             strResult = Replace(Mid(strAssign, strLeft.Length + intPos + 1, strAssign.Length - (intPos - 1 - strLeft.Length)), "%", " ")
             blnCLI_Valid = True
         Else

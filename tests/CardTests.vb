@@ -21,6 +21,39 @@ Public Class CardTests
         Assert.True(f.tmrBoard.Enabled)
         ' Outputs 1 and 3 of card 0 follow the closed mains and TRX switches.
         Assert.StartsWith("0 10100000 ", State().First(Function(l) l.StartsWith("0 ")))
+        ' The card asked for is opened, not the one last stored.
+        Assert.False(myK8055.Connect(2))
+        Assert.Equal("Card  2 not found", myK8055.ErrorMesage)
+    End Sub
+
+    <Fact>
+    Public Sub ConnectPulsesTheDossOutputOfAClosedDossSwitchOnly()
+        Station.Reset()
+        Dim pulsed As New HashSet(Of Integer)
+        Dim blnWatching As Boolean = True
+        ' Winlink TRX closed with DOSS output 6, Transponder open with DOSS output 7.
+        With SwitchedCircuit(3) : .IsClosed = True : .DOSS = True : .DigOutChannelDOSS = 6 : End With
+        With SwitchedCircuit(4) : .DOSS = True : .DigOutChannelDOSS = 7 : End With
+        Dim watcher As New Threading.Thread(Sub()
+                                                While blnWatching
+                                                    Dim strOut As String = State().First(Function(l) l.StartsWith("0 ")).Substring(2, 8)
+                                                    For intOut As Integer = 6 To 7
+                                                        If strOut(intOut - 1) = "1"c Then pulsed.Add(intOut)
+                                                    Next
+                                                    Threading.Thread.Sleep(10)
+                                                End While
+                                            End Sub)
+        watcher.Start()
+        Try
+            MainForm.Button2.PerformClick()
+        Finally
+            blnWatching = False
+            watcher.Join()
+            SwitchedCircuit(3).DOSS = False
+            SwitchedCircuit(4).DOSS = False
+        End Try
+        Assert.Equal({6}, pulsed.ToArray())
+        Assert.StartsWith("0 10100000 ", State().First(Function(l) l.StartsWith("0 ")))
     End Sub
 
     <Fact>

@@ -12,32 +12,49 @@ Public Class MinuteTests
         Scheduler.SendMailEvery = 2
         Scheduler.TimeToSendMail = 2
         Dim lngFrom As Long = SmtpLength()
-        Tick(MainForm.tmrEveryMinute)
-        Assert.Equal(1, Scheduler.TimeToSendMail)
-        Tick(MainForm.tmrEveryMinute)
-        Assert.Equal(2, Scheduler.TimeToSendMail)
+        Try
+            Tick(MainForm.tmrEveryMinute)
+            Assert.Equal(1, Scheduler.TimeToSendMail)
+            Tick(MainForm.tmrEveryMinute)
+            Assert.Equal(2, Scheduler.TimeToSendMail)
+        Finally
+            Ini_Read_part1()
+        End Try
         Dim mails() As String = MailsSince(lngFrom)
         Assert.Single(mails)
         Assert.Contains("Subject: [K8055RC]DARES Station info from TEST-STATION", mails(0))
     End Sub
 
-    <Fact>
-    Public Sub ScheduleSwitchesTheBatteryWhoseWindowIsOpenToCharging()
+    ''' <summary>
+    ''' The battery's window opened a minute ago; one of 1439 minutes passes midnight (unless it
+    ''' opened at 00:00 or 00:01). The other battery's window is twelve hours away.
+    ''' </summary>
+    <Theory>
+    <InlineData(1, 60)>
+    <InlineData(1, 1439)>
+    <InlineData(2, 1439)>
+    Public Sub ScheduleSwitchesTheBatteryWhoseWindowIsOpenToCharging(ByVal intBattery As Integer, ByVal intDuration As Integer)
         QuietMinutes()
         ChargerPowered(True)
+        Dim dtStart As Date = Now.AddMinutes(-1)
+        Dim dtOther As Date = Now.AddHours(12)
         With Charging
-            .startHourBatt1 = Now.Hour
-            .startMinuteBatt1 = Now.Minute
-            .startHourBatt2 = (Now.Hour + 12) Mod 24
+            If intBattery = 1 Then
+                .startHourBatt1 = dtStart.Hour : .startMinuteBatt1 = dtStart.Minute : .DurationBatt1 = intDuration
+                .startHourBatt2 = dtOther.Hour
+            Else
+                .startHourBatt2 = dtStart.Hour : .startMinuteBatt2 = dtStart.Minute : .DurationBatt2 = intDuration
+                .startHourBatt1 = dtOther.Hour
+            End If
         End With
         SwitchedCircuit(1).IsClosed = True
         SwitchedCircuit(2).IsClosed = True
         Try
             Tick(MainForm.tmrEveryMinute)
-            Assert.Equal(1, Charging.intBattCharging)
-            Assert.False(SwitchedCircuit(1).IsClosed)
-            Assert.True(SwitchedCircuit(2).IsClosed)
-            Assert.StartsWith("charging battery 1", MainForm.ToolStripStatusLabel3.Text)
+            Assert.Equal(intBattery, Charging.intBattCharging)
+            Assert.False(SwitchedCircuit(intBattery).IsClosed)
+            Assert.True(SwitchedCircuit(3 - intBattery).IsClosed)
+            Assert.StartsWith("charging battery " & intBattery, MainForm.ToolStripStatusLabel3.Text)
         Finally
             Ini_Read_part1()
         End Try

@@ -53,10 +53,16 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
-    Public Sub FolderMenusOpenTheProgramsFolder()
+    Public Sub FolderMenusOpenTheLogfileAndTheSettingsFolder()
         Station.Reset()
         Assert.Equal(cThisApp.strLogfileFolder, ArgumentsTo("explorer.exe", Sub() MainForm.OpenLogfileFolderToolStripMenuItem.PerformClick()))
-        Assert.Equal(cThisApp.strLogfileFolder, ArgumentsTo("explorer.exe", Sub() MainForm.OpenSettingsFolderToolStripMenuItem.PerformClick()))
+        ' Both are the program's folder; a settings folder of its own is the one opened.
+        cThisApp.strSettingsFolder = Path.GetTempPath()
+        Try
+            Assert.Equal(Path.GetTempPath(), ArgumentsTo("explorer.exe", Sub() MainForm.OpenSettingsFolderToolStripMenuItem.PerformClick()))
+        Finally
+            cThisApp.strSettingsFolder = cThisApp.strAppDataPath
+        End Try
     End Sub
 
     <Fact>

@@ -14,6 +14,7 @@ Module Station
     Public ReadOnly RepoFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
     Public ReadOnly StateFile As String = Path.Combine(Environment.CurrentDirectory, "k8055.state")
     Public ReadOnly SmtpLog As String = Path.Combine(RepoFolder, "stubs", "run", "smtp.log")
+    Public ReadOnly WebLoggerLog As String = Path.Combine(RepoFolder, "stubs", "run", "weblogger.log")
     Public Const WebLogger As String = "https://localhost/logger"
     Public Const Cards As String = "0 00000000 10000 128 51 0 0" & vbLf & "1 00000000 00000 0 0 0 0" & vbLf
     Private blnStarted As Boolean
@@ -155,8 +156,8 @@ Module Station
         Return If(File.Exists(SmtpLog), New FileInfo(SmtpLog).Length, 0)
     End Function
 
-    Private Function ReadFrom(ByVal strFile As String, ByVal lngFrom As Long) As String
-        ' The stand-in writes the mail after it answered the client.
+    Public Function ReadFrom(ByVal strFile As String, ByVal lngFrom As Long) As String
+        ' The stand-ins write their output after they answered the client.
         Threading.Thread.Sleep(500)
         Using fs As New FileStream(strFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             fs.Seek(lngFrom, SeekOrigin.Begin)

@@ -8,6 +8,14 @@ Public Class WebLoggerTests
         Assert.Equal(2, myPerformance.monitor_count)
         Assert.Equal("Modem", myPerformance.monitor_name(2))
         Assert.Equal("Station, 7", MainForm.ToolStripStatusLabel5.Text)
+
+        ' An ADD line that lacks its last switch is reported.
+        WebPost("profile", "station", "TEST-STATION", "profile", "MONITOR ADD PROCESS NAME=Modem INSTANCE=x WARNING=-1 ERROR=1 INTERVAL=1")
+        Try
+            Assert.Equal("K8055RC V1.0.0.0: Invalid command line option : , expected REPEATCOUNT=<value>", MessageOf(Sub() read_params_web()))
+        Finally
+            WebPost("profile", "station", "TEST-STATION", "profile", Profile)
+        End Try
     End Sub
 
     <Fact>

@@ -145,7 +145,7 @@ int32_t ReadAnalogChannel(int32_t Channel)
     return c->ain[Channel - 1];
 }
 
-void OutputAnalogChannel(int64_t Channel, int64_t Data)
+void OutputAnalogChannel(int32_t Channel, int32_t Data)
 {
     struct card *c = cur();
     if (!c || Channel < 1 || Channel > 2) return;
@@ -153,7 +153,7 @@ void OutputAnalogChannel(int64_t Channel, int64_t Data)
     save();
 }
 
-void SetDigitalChannel(int64_t Channel)
+void SetDigitalChannel(int32_t Channel)
 {
     struct card *c = cur();
     if (!c || Channel < 1 || Channel > 8) return;
@@ -161,7 +161,7 @@ void SetDigitalChannel(int64_t Channel)
     save();
 }
 
-void ClearDigitalChannel(int64_t Channel)
+void ClearDigitalChannel(int32_t Channel)
 {
     struct card *c = cur();
     if (!c || Channel < 1 || Channel > 8) return;
@@ -177,7 +177,7 @@ void SetAllDigital(void)
     save();
 }
 
-int32_t ReadDigitalChannel(int64_t Channel)
+int32_t ReadDigitalChannel(int32_t Channel)
 {
     struct card *c = cur();
     if (!c || Channel < 1 || Channel > 5) return 0;

@@ -6,7 +6,7 @@
 #include <time.h>
 #include <errno.h>
 
-void Sleep(int64_t dwMilliseconds)
+void Sleep(int32_t dwMilliseconds)
 {
     struct timespec ts;
     if (dwMilliseconds <= 0) return;

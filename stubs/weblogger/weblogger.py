@@ -8,6 +8,7 @@
 #   GET  command?station=X -> last command ("" if none); POST command (station, command)
 #   GET  profile?station=X -> last profile or 404 "no profile"; POST profile (station, profile)
 #   GET  <base> -> HTML page of all stations
+#   GET  /downloads/<file> -> that file of the downloads folder, or 404 (the update site)
 # The plain-http port is also an HTTP proxy for absolute http:// URLs (answers with
 # a file from the downloads folder or with this page) and tunnels CONNECT to localhost.
 # Usage: python3 weblogger.py   (env WEBLOGGER_DATA, WEBLOGGER_DOWNLOADS,
@@ -137,6 +138,8 @@ class Handler(BaseHTTPRequestHandler):
             if self.server.name != "http":
                 return self.reply(400, "not a proxy")
             return self.proxy(url)
+        if url.path.startswith("/downloads/"):
+            return self.proxy(url, page_if_missing=False)
         form = parse_qs(url.query, keep_blank_values=True)
         if self.command == "POST":
             n = int(self.headers.get("Content-Length") or 0)
@@ -154,12 +157,14 @@ class Handler(BaseHTTPRequestHandler):
             return self.reply(400, "missing station")
         fn(code, form)
 
-    def proxy(self, url):
+    def proxy(self, url, page_if_missing=True):
         name = url.path.rstrip("/").rsplit("/", 1)[-1]
         path = os.path.join(DOWNLOADS, name)
         if name and not name.startswith(".") and os.path.isfile(path):
             with open(path, "rb") as f:
                 return self.reply(200, f.read(), "application/octet-stream")
+        if not page_if_missing:
+            return self.reply(404, "no such file")
         self.reply(200, page(), "text/html; charset=utf-8")
 
     def api_register(self, code, form):
