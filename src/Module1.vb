@@ -290,8 +290,7 @@ Module Module1
     End Structure
 
     ''' <summary>
-    ''' The Select Case blocks in this module test the literal numbers 1 to 5, so these values must
-    ''' not be renumbered. They rise from low fatal through OK to high fatal.
+    ''' The values rise from low fatal through OK to high fatal.
     ''' </summary>
     Public Enum MeterAlarms
         LowFatal = 1
@@ -1944,15 +1943,15 @@ Module Module1
             ' Two decimals; a MeterAlarm of 0 adds no alarm text.
             strBody = strBody & vbCrLf & "Meter " & MeterCircuit(i).Label & ", Value = " & CStr(Format(MeterCircuit(i).MeterValue, "##0.00")) & MeterCircuit(i).MeterUnits
             Select Case MeterCircuit(i).MeterAlarm
-                Case 1
+                Case MeterAlarms.LowFatal
                     strBody = strBody & ", Meter Alarm : Low Fatal"
-                Case 2
+                Case MeterAlarms.LowWarning
                     strBody = strBody & ", Meter Alarm : Low Warning"
-                Case 3
+                Case MeterAlarms.OK
                     strBody = strBody & ", Meter Alarm : OK"
-                Case 4
+                Case MeterAlarms.HighWarning
                     strBody = strBody & ", Meter Alarm : High Warning"
-                Case 5
+                Case MeterAlarms.HighFatal
                     strBody = strBody & ", Meter Alarm : High Fatal"
             End Select
         Next i
@@ -2089,38 +2088,38 @@ Module Module1
 
         Select Case MeterCircuit(0).MeterAlarm
 
-            Case 1
+            Case MeterAlarms.LowFatal
                 strSeverityZero = "E"
 
-            Case 2
+            Case MeterAlarms.LowWarning
                 strSeverityZero = "W"
 
-            Case 3
+            Case MeterAlarms.OK
                 strSeverityZero = "I"
 
-            Case 4
+            Case MeterAlarms.HighWarning
                 strSeverityZero = "W"
 
-            Case 5
+            Case MeterAlarms.HighFatal
                 strSeverityZero = "E"
 
         End Select
 
         Select Case MeterCircuit(1).MeterAlarm
 
-            Case 1
+            Case MeterAlarms.LowFatal
                 strSeverityone = "E"
 
-            Case 2
+            Case MeterAlarms.LowWarning
                 strSeverityone = "W"
 
-            Case 3
+            Case MeterAlarms.OK
                 strSeverityone = "I"
 
-            Case 4
+            Case MeterAlarms.HighWarning
                 strSeverityone = "W"
 
-            Case 5
+            Case MeterAlarms.HighFatal
                 strSeverityone = "E"
 
         End Select
@@ -2143,19 +2142,19 @@ Module Module1
         'meter
         Select Case MeterCircuit(intMeter).MeterAlarm
 
-            Case 1
+            Case MeterAlarms.LowFatal
                 strSeverity = "E"
 
-            Case 2
+            Case MeterAlarms.LowWarning
                 strSeverity = "W"
 
-            Case 3
+            Case MeterAlarms.OK
                 strSeverity = "I"
 
-            Case 4
+            Case MeterAlarms.HighWarning
                 strSeverity = "W"
 
-            Case 5
+            Case MeterAlarms.HighFatal
                 strSeverity = "E"
 
         End Select
@@ -2181,15 +2180,15 @@ Module Module1
 
                         ' A MeterAlarm of 0 matches no case, and MeterColor keeps its last value.
                         Select Case .MeterAlarm
-                            Case 1
+                            Case MeterAlarms.LowFatal
                                 .MeterColor = Col_Meter_Fatal
-                            Case 2
+                            Case MeterAlarms.LowWarning
                                 .MeterColor = Col_Meter_Warning
-                            Case 3
+                            Case MeterAlarms.OK
                                 .MeterColor = Col_Meter_OK
-                            Case 4
+                            Case MeterAlarms.HighWarning
                                 .MeterColor = Col_Meter_Warning
-                            Case 5
+                            Case MeterAlarms.HighFatal
                                 .MeterColor = Col_Meter_Fatal
                         End Select
 
@@ -2209,15 +2208,15 @@ Module Module1
                         Form1.lblTempValue.Text = Format(.MeterValue, "##0.0")
 
                         Select Case .MeterAlarm
-                            Case 1
+                            Case MeterAlarms.LowFatal
                                 .MeterColor = Col_Meter_Fatal
-                            Case 2
+                            Case MeterAlarms.LowWarning
                                 .MeterColor = Col_Meter_Warning
-                            Case 3
+                            Case MeterAlarms.OK
                                 .MeterColor = Col_Meter_OK
-                            Case 4
+                            Case MeterAlarms.HighWarning
                                 .MeterColor = Col_Meter_Warning
-                            Case 5
+                            Case MeterAlarms.HighFatal
                                 .MeterColor = Col_Meter_Fatal
                         End Select
 
@@ -2405,7 +2404,7 @@ Module Module1
 
         Select Case MeterCircuit(1).MeterAlarm
 
-            Case 3 ' OK
+            Case MeterAlarms.OK
 
                 If blnFanIsOn Then
                     ' The counter must exceed intFanMinimumMinutes, so with 10 a count of exactly
@@ -2419,7 +2418,7 @@ Module Module1
 
             ' Starting the fan resets intFanOnMinutes to 0. In HighFatal or a low band nothing
             ' changes here, so a running fan keeps running.
-            Case 4 ' High Warning
+            Case MeterAlarms.HighWarning
 
                 If Not blnFanIsOn Then
                     blnFanIsOn = True
@@ -3213,7 +3212,7 @@ Module Module1
 
     ''' <summary>
     ''' Colours the diagram from the switch states and the voltage meter. The rails and the supply
-    ''' side of every load follow only whether MeterCircuit(0) is in the OK band (3); a load's
+    ''' side of every load follow only whether MeterCircuit(0) is in the OK band; a load's
     ''' output side is drawn up only when its switch is closed and it has power.
     ''' </summary>
     Public Sub CircuitCheck()
@@ -3232,7 +3231,7 @@ Module Module1
 
                 Select Case MeterCircuit(0).MeterAlarm
 
-                    Case 3
+                    Case MeterAlarms.OK
 
                         .lsDCPlusRight.BorderColor = Col_Circuit_Up
                         .lsDCMin.BorderColor = Col_Circuit_Up
@@ -3387,7 +3386,7 @@ Module Module1
                 'Control of other circuits
                 Select Case MeterCircuit(0).MeterAlarm
 
-                    Case 3
+                    Case MeterAlarms.OK
                         'alles werkt
 
                         .Rect1.BorderColor = Col_Circuit_Up
@@ -3519,7 +3518,7 @@ Module Module1
                     .ls2_8.BorderColor = Col_Circuit_Down
                 End If
 
-                If Not SwitchedCircuit(1).IsClosed And Not MeterCircuit(0).MeterAlarm = 3 Then
+                If Not SwitchedCircuit(1).IsClosed And Not MeterCircuit(0).MeterAlarm = MeterAlarms.OK Then
                     'If Voltage 0 not OK, then this one dies 
                     .ls6_1.BorderColor = Col_Circuit_Down
                     .RectComputer.BorderColor = Col_Circuit_Down
