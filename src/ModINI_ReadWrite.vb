@@ -141,9 +141,6 @@ Module ModINI_ReadWrite
         Dim intStartX As Integer, intStartY As Integer
         Dim intMaxX As Integer, intMaxY As Integer
         Dim intBottom As Integer, intRight As Integer
-        Dim intMonitorCount As Integer
-        For intMonitorCount = 0 To System.Windows.Forms.Screen.AllScreens.Count - 1
-        Next
 
         intMaxY = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height
         intMaxX = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width

@@ -1941,7 +1941,7 @@ Module Module1
 
         For i As Integer = 0 To 1
             ' Two decimals; a MeterAlarm of 0 adds no alarm text.
-            strBody = strBody & vbCrLf & "Meter " & MeterCircuit(i).Label & ", Value = " & CStr(Format(MeterCircuit(i).MeterValue, "##0.00")) & MeterCircuit(i).MeterUnits
+            strBody = strBody & vbCrLf & "Meter " & MeterCircuit(i).Label & ", Value = " & Format(MeterCircuit(i).MeterValue, "##0.00") & MeterCircuit(i).MeterUnits
             Select Case MeterCircuit(i).MeterAlarm
                 Case MeterAlarms.LowFatal
                     strBody = strBody & ", Meter Alarm : Low Fatal"
@@ -2532,7 +2532,7 @@ Module Module1
                 ' range of 25, a raw 128 gives 128 * 25 / 255 = 12.55 V; with the temperature
                 ' range of 100, a raw 153 gives exactly 60.0 C. ScaleRangeStart is not added, so
                 ' the mapping assumes the scale starts at 0.
-                scaleMultiplier = CDbl(.ScaleRange / 255)
+                scaleMultiplier = .ScaleRange / 255
                 intAnalog = myK8055.AnalogGet(.intAnalogIn)
                 .MeterValue = intAnalog * scaleMultiplier
 

@@ -772,7 +772,7 @@ Public Class clsOS_Performance
             'Total Physical Memory in MB
             Dim LTotalMB As Integer
             LTotalMB = My.Computer.Info.TotalPhysicalMemory / 1024 / 1024
-            Return CInt(LTotalMB)
+            Return LTotalMB
         End Get
     End Property
     Public ReadOnly Property DriveC_FreeMB() As Integer
@@ -781,7 +781,7 @@ Public Class clsOS_Performance
             Dim cdrv As System.IO.DriveInfo
             cdrv = My.Computer.FileSystem.GetDriveInfo("C:\")
             LFreeMB = cdrv.TotalFreeSpace / 1024 / 1024
-            Return CInt(LFreeMB)
+            Return LFreeMB
         End Get
     End Property
     Private Function Drive_FreeMB(ByVal drive As String) As Long
@@ -794,7 +794,7 @@ Public Class clsOS_Performance
         Catch ex As Exception
             Return -1 'Error
         End Try
-        Return CInt(LFreeMB)
+        Return LFreeMB
     End Function
 
     '-------------------------------------------------------------------------

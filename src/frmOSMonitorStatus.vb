@@ -6,11 +6,10 @@ Public Class frmOSMonitorStatus
 
     Public Sub display_general()
         Dim sTemp, sOverallStatus As String
-        Dim i, j As Integer
+        Dim i As Integer
         ' -------------------------------------------------------------------------------------------
         rtbOverallStatus.Clear()
         i = myPerformance.monitor_count
-        j = myPerformance.monitor_highest_severity
 
         ' Severity -1 to 2 maps to a word; any other value shows asterisks instead of failing.
         Select Case myPerformance.monitor_highest_severity

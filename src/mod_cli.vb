@@ -11,11 +11,8 @@ Module mod_cli
     Function cli_main(ByVal strCommandLine As String, ByVal intLineNumber As Integer) As Boolean
 
         Dim sSplitted() As String
-        Dim i As Integer
 
         sSplitted = Split(strCommandLine, " ")
-        For i = 0 To sSplitted.Count - 1
-        Next
         Select Case sSplitted(0)
             Case "MONITOR"
                 cli_monitor(sSplitted, intLineNumber)
@@ -247,7 +244,6 @@ Module mod_cli
 
         Dim strValue As String
         Dim intPos As Integer
-        Dim intEndPos As Integer
 
         strValue = ""
         '-------- extract <value>

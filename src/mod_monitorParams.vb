@@ -14,12 +14,7 @@ Module mod_MonitorParams
 
     Sub read_params_web()
 
-        Dim strProfileName As String
-        Dim strProfileVersion As String
         Dim sSplitted() As String
-
-        strProfileName = myPerformance.ProfileVersion
-
 
         ' The response is parsed only when MonitorProfileCheck returns True.
         If MonitorProfileCheck() Then
@@ -80,7 +75,6 @@ Module mod_MonitorParams
 
     Sub write_params()
 
-        Dim iFileNo As Integer
         Dim strFilePath As String
         Dim intMonitorCount As Integer
         Dim strMonitor_CLI As String
