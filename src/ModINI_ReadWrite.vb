@@ -6,60 +6,60 @@ Module ModINI_ReadWrite
     Public Sub Ini_Read_part1()
 
         Dim myIniFile As New IniFile(cThisApp.strIniFilePath)
-        Dim s As String
+        Dim section As String
 
-        s = "Main"
+        section = "Main"
         Dim intTop, intLeft As Integer
         ' The default -1 makes setFormPos center the form when no position has been saved.
-        intTop = myIniFile.GetInteger(s, "Top", -1)
-        intLeft = myIniFile.GetInteger(s, "Left", -1)
+        intTop = myIniFile.GetInteger(section, "Top", -1)
+        intLeft = myIniFile.GetInteger(section, "Left", -1)
         setFormPos(Form1, intTop, intLeft)
 
         ' The default is a semicolon-separated list of card IDs.
-        AppEnvironment.K8055_CardIDs = myIniFile.GetString(s, "K8055_CardIDs", "0;1")
-        cThisApp.blnLite = myIniFile.GetBoolean(s, "Lite", False)
+        AppEnvironment.K8055_CardIDs = myIniFile.GetString(section, "K8055_CardIDs", "0;1")
+        cThisApp.blnLite = myIniFile.GetBoolean(section, "Lite", False)
 
-        s = "Email"
-        Email.AddressFrom = myIniFile.GetString(s, "From", "john.doe@domain.com")
-        Email.SMTP = myIniFile.GetString(s, "SMTP", "smtp.yourdomain.com")
-        Email.Username = myIniFile.GetString(s, "Username", "your-username")
-        Email.Password = myIniFile.GetString(s, "Password", "your-password")
+        section = "Email"
+        Email.AddressFrom = myIniFile.GetString(section, "From", "john.doe@domain.com")
+        Email.SMTP = myIniFile.GetString(section, "SMTP", "smtp.yourdomain.com")
+        Email.Username = myIniFile.GetString(section, "Username", "your-username")
+        Email.Password = myIniFile.GetString(section, "Password", "your-password")
         ' Any value other than this literal is treated as encrypted. The key must match the one
         ' EnCrypt uses in Ini_Write, or the saved password will not decode.
         If Email.Password <> "your_email_password" Then
             Email.Password = DeCrypt(Email.Password, "ENCRYPTION_KEY_PLACEHOLDER")
         End If
-        Email.AddressTo = myIniFile.GetString(s, "To", "john.doe@domain.com")
-        Email.AddressCc = myIniFile.GetString(s, "Cc", "john.doe@domain.com")
-        Email.SubjectPrefix = myIniFile.GetString(s, "SubjectPrefix", "//WL2K R/ ")
-        Scheduler.SendMailEvery = myIniFile.GetInteger(s, "SendEveryMinutes", 360)
+        Email.AddressTo = myIniFile.GetString(section, "To", "john.doe@domain.com")
+        Email.AddressCc = myIniFile.GetString(section, "Cc", "john.doe@domain.com")
+        Email.SubjectPrefix = myIniFile.GetString(section, "SubjectPrefix", "//WL2K R/ ")
+        Scheduler.SendMailEvery = myIniFile.GetInteger(section, "SendEveryMinutes", 360)
 
-        s = "StationInfo"  'Read into weblogging program
-        StationInfo.Callsign = myIniFile.GetString(s, "Callsign", "NOCALL")
-        StationInfo.StationCode = myIniFile.GetString(s, "StationCode", "not defined")
-        StationInfo.ContactInfo = myIniFile.GetString(s, "ContactInfo", "John Doe phone +123 456 7890")
-        StationInfo.MH_Locator = myIniFile.GetString(s, "Maidenhead_locator", "JO21AX")
-        StationInfo.StreetAddress = myIniFile.GetString(s, "Street Address", "Zenderstraat 73, Ham-city")
-        StationInfo.PHG = myIniFile.GetString(s, "PHG", "P=10 Watt, H=10 meter, G=6 dB")
-        StationInfo.Frequency = myIniFile.GetString(s, "Frequency", "not defined")
-        StationInfo.IsRMSRelay = myIniFile.GetBoolean(s, "IsRMSRelay", False)
+        section = "StationInfo"  'Read into weblogging program
+        StationInfo.Callsign = myIniFile.GetString(section, "Callsign", "NOCALL")
+        StationInfo.StationCode = myIniFile.GetString(section, "StationCode", "not defined")
+        StationInfo.ContactInfo = myIniFile.GetString(section, "ContactInfo", "John Doe phone +123 456 7890")
+        StationInfo.MH_Locator = myIniFile.GetString(section, "Maidenhead_locator", "JO21AX")
+        StationInfo.StreetAddress = myIniFile.GetString(section, "Street Address", "Zenderstraat 73, Ham-city")
+        StationInfo.PHG = myIniFile.GetString(section, "PHG", "P=10 Watt, H=10 meter, G=6 dB")
+        StationInfo.Frequency = myIniFile.GetString(section, "Frequency", "not defined")
+        StationInfo.IsRMSRelay = myIniFile.GetBoolean(section, "IsRMSRelay", False)
 
-        s = "WebLogger"
-        AppEnvironment.strHostWebLogger = myIniFile.GetString(s, "HostWebLogger", "127.0.0.1")
-        AppEnvironment.strWebLoggerPath = myIniFile.GetString(s, "PathWebLogger", "logger")
-        Scheduler.WebLoggerEvery = myIniFile.GetInteger(s, "LogEveryMinutes", 15)
+        section = "WebLogger"
+        AppEnvironment.strHostWebLogger = myIniFile.GetString(section, "HostWebLogger", "127.0.0.1")
+        AppEnvironment.strWebLoggerPath = myIniFile.GetString(section, "PathWebLogger", "logger")
+        Scheduler.WebLoggerEvery = myIniFile.GetInteger(section, "LogEveryMinutes", 15)
 
         ' Values are not range-checked. CheckCharging subtracts 1440 only once, so the start plus
         ' the duration should stay below 2880 minutes. Defaults are 11:00 for 60 minutes and 15:00
         ' for 120 minutes.
-        s = "ChargingSchedule"
+        section = "ChargingSchedule"
         With Charging
-            .startHourBatt1 = myIniFile.GetInteger(s, "StartHourBattery1", 11)
-            .startMinuteBatt1 = myIniFile.GetInteger(s, "StartMinuteBattery1", 0)
-            .DurationBatt1 = myIniFile.GetInteger(s, "DurationBattery1", 60)
-            .startHourBatt2 = myIniFile.GetInteger(s, "StartHourBattery2", 15)
-            .startMinuteBatt2 = myIniFile.GetInteger(s, "StartMinuteBattery2", 0)
-            .DurationBatt2 = myIniFile.GetInteger(s, "DurationBattery2", 120)
+            .startHourBatt1 = myIniFile.GetInteger(section, "StartHourBattery1", 11)
+            .startMinuteBatt1 = myIniFile.GetInteger(section, "StartMinuteBattery1", 0)
+            .DurationBatt1 = myIniFile.GetInteger(section, "DurationBattery1", 60)
+            .startHourBatt2 = myIniFile.GetInteger(section, "StartHourBattery2", 15)
+            .startMinuteBatt2 = myIniFile.GetInteger(section, "StartMinuteBattery2", 0)
+            .DurationBatt2 = myIniFile.GetInteger(section, "DurationBattery2", 120)
         End With
     End Sub
 
@@ -70,45 +70,45 @@ Module ModINI_ReadWrite
     Public Sub Ini_Read_part2()
 
         Dim myIniFile As New IniFile(cThisApp.strIniFilePath)
-        Dim s As String, prefix As String
+        Dim section As String, prefix As String
 
-        s = "Switches"
+        section = "Switches"
         For i As Integer = 0 To 4
             prefix = "Switch_" & i & "_"
             With SwitchedCircuit(i)
-                .Label = myIniFile.GetString(s, prefix & "Label", prefix & "label")
+                .Label = myIniFile.GetString(section, prefix & "Label", prefix & "label")
                 ' Channel defaults are 1-based (i + 1), so switch 0 maps to channel 1.
-                .DigOutChannel = myIniFile.GetInteger(s, prefix & "DigitalOUT", i + 1)
-                .DigInChannel = myIniFile.GetInteger(s, prefix & "DigitalIN", i + 1)
-                .IsClosed = myIniFile.GetBoolean(s, prefix & "IsClosed", False)
-                .DOSS = myIniFile.GetBoolean(s, prefix & "DOSS", False)
-                .DigOutChannelDOSS = myIniFile.GetInteger(s, prefix & "DigitalOUTDOSS", i + 1)
+                .DigOutChannel = myIniFile.GetInteger(section, prefix & "DigitalOUT", i + 1)
+                .DigInChannel = myIniFile.GetInteger(section, prefix & "DigitalIN", i + 1)
+                .IsClosed = myIniFile.GetBoolean(section, prefix & "IsClosed", False)
+                .DOSS = myIniFile.GetBoolean(section, prefix & "DOSS", False)
+                .DigOutChannelDOSS = myIniFile.GetInteger(section, prefix & "DigitalOUTDOSS", i + 1)
             End With
         Next
 
-        s = "Meters"
+        section = "Meters"
         For i As Integer = 0 To 1
             prefix = "Meter_" & i & "_"
             With MeterCircuit(i)
-                .Label = myIniFile.GetString(s, prefix & "Label", prefix & "label")
+                .Label = myIniFile.GetString(section, prefix & "Label", prefix & "label")
                 ' The key is named DigitalIN but holds the analog input. Ini_Write uses the same
                 ' key.
-                .intAnalogIn = myIniFile.GetInteger(s, prefix & "DigitalIN", i + 1)
-                .MeterUnits = myIniFile.GetString(s, prefix & "Units", "X")
-                .ScaleRangeStart = myIniFile.GetInteger(s, prefix & "scalerangestart", 0)
-                .ScaleRangeEnd = myIniFile.GetInteger(s, prefix & "scalerangeend", 100)
-                .minLowFatalValue = myIniFile.GetInteger(s, prefix & "minlowfatal", 0)
-                .maxLowFatalValue = myIniFile.GetInteger(s, prefix & "maxlowfatal", 0)
-                .minLowWarningValue = myIniFile.GetInteger(s, prefix & "minlowwarning", 0)
-                .maxLowWarningValue = myIniFile.GetInteger(s, prefix & "maxlowwarning", 0)
-                .minOKValue = myIniFile.GetInteger(s, prefix & "minOK", 0)
-                .maxOKValue = myIniFile.GetInteger(s, prefix & "maxOK", 70)
-                .minHighWarningValue = myIniFile.GetInteger(s, prefix & "minhighwarning", 0)
-                .maxHighWarningValue = myIniFile.GetInteger(s, prefix & "maxhighwarning", 0)
-                .minHighFatalValue = myIniFile.GetInteger(s, prefix & "minhighfatal", 70)
-                .maxHighFatalValue = myIniFile.GetInteger(s, prefix & "maxhighfatal", 100)
-                .intDigitalOutWarning = myIniFile.GetInteger(s, prefix & "DigitalOUTwarning", -1)
-                .intDigitalOutFatal = myIniFile.GetInteger(s, prefix & "DigitalOUTfatal", -1)
+                .intAnalogIn = myIniFile.GetInteger(section, prefix & "DigitalIN", i + 1)
+                .MeterUnits = myIniFile.GetString(section, prefix & "Units", "X")
+                .ScaleRangeStart = myIniFile.GetInteger(section, prefix & "scalerangestart", 0)
+                .ScaleRangeEnd = myIniFile.GetInteger(section, prefix & "scalerangeend", 100)
+                .minLowFatalValue = myIniFile.GetInteger(section, prefix & "minlowfatal", 0)
+                .maxLowFatalValue = myIniFile.GetInteger(section, prefix & "maxlowfatal", 0)
+                .minLowWarningValue = myIniFile.GetInteger(section, prefix & "minlowwarning", 0)
+                .maxLowWarningValue = myIniFile.GetInteger(section, prefix & "maxlowwarning", 0)
+                .minOKValue = myIniFile.GetInteger(section, prefix & "minOK", 0)
+                .maxOKValue = myIniFile.GetInteger(section, prefix & "maxOK", 70)
+                .minHighWarningValue = myIniFile.GetInteger(section, prefix & "minhighwarning", 0)
+                .maxHighWarningValue = myIniFile.GetInteger(section, prefix & "maxhighwarning", 0)
+                .minHighFatalValue = myIniFile.GetInteger(section, prefix & "minhighfatal", 70)
+                .maxHighFatalValue = myIniFile.GetInteger(section, prefix & "maxhighfatal", 100)
+                .intDigitalOutWarning = myIniFile.GetInteger(section, prefix & "DigitalOUTwarning", -1)
+                .intDigitalOutFatal = myIniFile.GetInteger(section, prefix & "DigitalOUTfatal", -1)
                 ' Abs lets the scale run in either direction. Example: start 0 and end 100 give a
                 ' range of 100, with changes of 0.5, 1.5 and 5.
                 .ScaleRange = Math.Abs(.ScaleRangeStart - .ScaleRangeEnd)
@@ -119,14 +119,14 @@ Module ModINI_ReadWrite
             End With
         Next
 
-        s = "Digital Inputs"
+        section = "Digital Inputs"
         For i As Integer = 0 To UBound(DigiInputs)
 
             prefix = "DigitalInput_" & i & "_"
             With DigiInputs(i)
                 ' Every input without a saved label defaults to "FireAlarm".
-                .Label = myIniFile.GetString(s, prefix & "Label", "FireAlarm")
-                .intDigitalIn = myIniFile.GetInteger(s, prefix & "DigitalIN", i + 1)
+                .Label = myIniFile.GetString(section, prefix & "Label", "FireAlarm")
+                .intDigitalIn = myIniFile.GetInteger(section, prefix & "DigitalIN", i + 1)
             End With
         Next
     End Sub

@@ -197,28 +197,26 @@ Public Class clsK8055
         'Returns state of digital input channel
 
         Dim intCardID As Integer
-        Dim c_DeviceNumber As Integer
         Select Case intChannel
             ' Digital inputs are 1 to 5 per card, using the same tens-digit card numbering as the
             ' outputs.
             Case 1 To 5
-                c_DeviceNumber = 0
+                intCardID = 0
             Case 11 To 15
-                c_DeviceNumber = 1
+                intCardID = 1
             Case 21 To 25
-                c_DeviceNumber = 2
+                intCardID = 2
             Case 31 To 35
-                c_DeviceNumber = 3
+                intCardID = 3
             Case Else
                 set_error("K8055, Invalid digital input channel " & intChannel)
                 ' An invalid channel returns False, which cannot be told apart from a low input;
                 ' check HasErrors to distinguish them.
                 Return False
         End Select
-        SelectK8055_Card(c_DeviceNumber)
-        intCardID = intChannel - c_DeviceNumber * 10
+        SelectK8055_Card(intCardID)
         DigitalGet = False
-        If ReadDigitalChannel(intCardID) Then DigitalGet = True
+        If ReadDigitalChannel(intChannel - intCardID * 10) Then DigitalGet = True
     End Function
     ''' <summary>
     ''' No card is selected here, so this applies to whichever card the driver currently has
@@ -230,26 +228,24 @@ Public Class clsK8055
 
     Public Function AnalogGet(ByVal intChannel As Integer) As Integer
         Dim intCardID As Integer
-        Dim c_DeviceNumber As Integer
         Select Case intChannel
             ' Analog channels are 1 and 2 per card, e.g. 12 is card 1, channel 2.
             Case 1 To 2
-                c_DeviceNumber = 0
+                intCardID = 0
             Case 11 To 12
-                c_DeviceNumber = 1
+                intCardID = 1
             Case 21 To 22
-                c_DeviceNumber = 2
+                intCardID = 2
             Case 31 To 32
-                c_DeviceNumber = 3
+                intCardID = 3
             Case Else
                 set_error("K8055, Invalid analog input channel " & intChannel)
                 ' -1 marks an invalid channel, since it is outside the values returned for a read.
                 Return -1
         End Select
 
-        SelectK8055_Card(c_DeviceNumber)
-        intCardID = intChannel - c_DeviceNumber * 10
-        Return ReadAnalogChannel(intCardID)
+        SelectK8055_Card(intCardID)
+        Return ReadAnalogChannel(intChannel - intCardID * 10)
     End Function
     Public Sub AnalogPut(ByVal intChannel As Integer, ByVal Data As Integer)
 

@@ -186,16 +186,14 @@ Public Class clsOS_Performance
         ' Stores the absolute time and both uptimes so the next start can compute downtime.
         ' Downtime is measured only from the last Tick, so calling it more often narrows the
         ' error.
-        Dim cc As Long = UnixSeconds()
+        Dim lngNow As Long = UnixSeconds()
         '
-        SetAbstime("App", cc)
-        SetAbstime("System", cc)
+        SetAbstime("App", lngNow)
+        SetAbstime("System", lngNow)
         '
-        Dim cc1 As Long = AppUptimeSeconds
-        SetUptime("App", cc1)
+        SetUptime("App", AppUptimeSeconds)
         '
-        Dim cc2 As Long = SysUptimeSeconds
-        SetUptime("System", cc2)
+        SetUptime("System", SysUptimeSeconds)
         '
     End Sub
 
@@ -212,22 +210,20 @@ Public Class clsOS_Performance
         arr = Split(strServerList, ";")
         '
         'Walk throu list
-        Dim en As Integer
-        Dim cc As String
-        en = arr.Count
+        Dim strServer As String
         ' Servers are pinged one after another, each waiting up to the timeout, so a long list can
         ' block for several seconds per unreachable entry.
-        For Each cc In arr
-            If (PingServer(cc) = 1) Then
+        For Each strServer In arr
+            If (PingServer(strServer) = 1) Then
                 i = i + 1
             Else
-                strStatus = strStatus & " " & cc & ":FAIL"
+                strStatus = strStatus & " " & strServer & ":FAIL"
             End If
         Next
 
         ' "OK" only when every entry answered. Otherwise the status lists each failing entry. For
         ' "a;b;c" with b down, the result is 2 and the status is " b:FAIL".
-        If (i = en) Then
+        If (i = arr.Count) Then
             strStatus = "OK"
         End If
         Return i 'count

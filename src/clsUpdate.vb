@@ -470,38 +470,38 @@ Public Class clsUpdate
     End Function
 
     Private Function isUpToDate() As Boolean
-        Dim strRetVal As Boolean = False
+        Dim blnRetVal As Boolean = False
 
         With c_AppInfo
             If .InstalledMajor = -1 Then ' difference on Major version -> this file is just bad
-                strRetVal = False
+                blnRetVal = False
             ElseIf .ReleasedMajor > .InstalledMajor Then ' difference on Major version -> this file is just bad
-                strRetVal = False
+                blnRetVal = False
             ElseIf .ReleasedMajor = .InstalledMajor Then
                 If .ReleasedMinor > .InstalledMinor Then    ' diff on minor is acceptable 
-                    strRetVal = False
+                    blnRetVal = False
                 ElseIf .ReleasedMinor = .InstalledMinor Then
                     If .ReleasedBuild > .InstalledBuild Then    ' diff on minor is acceptable 
-                        strRetVal = False
+                        blnRetVal = False
                     ElseIf .ReleasedBuild = .InstalledBuild Then
                         If .ReleasedRevision > .InstalledRevision Then    ' diff on minor is acceptable 
-                            strRetVal = False
+                            blnRetVal = False
                         Else
-                            strRetVal = True
+                            blnRetVal = True
                         End If
                     Else ' Installed build is higher
-                        strRetVal = True
+                        blnRetVal = True
                     End If
                 Else ' Installed minor is higher
-                    strRetVal = True
+                    blnRetVal = True
                 End If
             Else
-                strRetVal = True
+                blnRetVal = True
 
             End If
         End With
 
-        Return strRetVal
+        Return blnRetVal
     End Function
 
 
