@@ -460,8 +460,7 @@ Module Module1
     Public cThisApp As ThisApp
 
     ''' <summary>
-    ''' VU_led_height (10) is also the card-ID multiplier in InRange and a general 10 px drawing
-    ''' offset.
+    ''' VU_led_height (10) is also a general 10 px drawing offset.
     ''' </summary>
     Public Const VU_led_width As Integer = 6
     Public Const VU_led_top As Integer = 6
@@ -644,10 +643,9 @@ Module Module1
 
     ''' <summary>
     ''' Checks a channel number against every card in the ';'-separated ID list. Channel numbers
-    ''' carry the card ID in the tens: the card ID is multiplied by VU_led_height, which is 10, and
-    ''' subtracted before the range test. With IDs "0;1", channel 13 fails for card 0 (13 is outside
-    ''' 1..8) and passes for card 1 (13 - 10 = 3). The first card that fits returns True; if none
-    ''' fits the result stays False.
+    ''' carry the card ID in the tens: the card ID times 10 is subtracted before the range test.
+    ''' With IDs "0;1", channel 13 fails for card 0 (13 is outside 1..8) and passes for card 1
+    ''' (13 - 10 = 3). The first card that fits returns True; if none fits the result stays False.
     ''' </summary>
     Public Function InRange(ByVal strCardIDs As String, ByVal intChannel As Integer, ByVal intLower As Integer, intUpper As Integer) As Boolean
 
@@ -664,9 +662,7 @@ Module Module1
             ' Val reads the leading number of the ID text, so an ID that is not a number counts as
             ' card 0.
             intCardIDVal = CInt(Val(strCardID))
-            ' The card offset reuses the drawing constant VU_led_height, so changing that constant
-            ' also changes which card every configured channel belongs to.
-            intCompensatedChannel = intChannel - intCardIDVal * VU_led_height ' channel on actual card
+            intCompensatedChannel = intChannel - intCardIDVal * 10 ' channel on actual card
 
             If intCompensatedChannel >= intLower And intCompensatedChannel <= intUpper Then
                 InRange = True
@@ -679,12 +675,12 @@ Module Module1
 
     Public Sub check4update(ByVal blnInteractive As Boolean)
 
-        Dim clsUpdate_ As New clsUpdate
+        Dim myUpdate As New clsUpdate
         Dim strDLURL As String
         Dim strDLURLOSMMapTool As String
 
-        clsUpdate_.AppPath = Application.ExecutablePath()
-        clsUpdate_.Interactive = blnInteractive
+        myUpdate.AppPath = Application.ExecutablePath()
+        myUpdate.Interactive = blnInteractive
 
         strDLURL = Environment.GetEnvironmentVariable("VELSAVIO_DOWNLOAD") ' settings for my local win7 laptop, so new releases are available on my network, for windows update service home auto pc's and update via internet
         strDLURLOSMMapTool = Environment.GetEnvironmentVariable("VELSAVIO_DOWNLOAD_OSMMAPTOOL") ' settings for my local win7 laptop, so new releases are available on my network, for windows update service home auto pc's and update via internet
@@ -693,14 +689,14 @@ Module Module1
         ' "", so the next source is tried. The first variable wins over the second, and the
         ' built-in address is the last resort.
         If strDLURL <> "" Then
-            clsUpdate_.DownloadURL = strDLURL
+            myUpdate.DownloadURL = strDLURL
         ElseIf strDLURLOSMMapTool <> "" Then
-            clsUpdate_.DownloadURL = strDLURLOSMMapTool
+            myUpdate.DownloadURL = strDLURLOSMMapTool
         Else
-            clsUpdate_.DownloadURL = "https://www.velsavio.example/downloads"
+            myUpdate.DownloadURL = "https://www.velsavio.example/downloads"
         End If
 
-        clsUpdate_.Process()
+        myUpdate.Process()
 
     End Sub
 
@@ -1520,7 +1516,7 @@ Module Module1
 
                     .lblVoltageUnits.Text = MeterCircuit(0).MeterUnits
 
-                    .lblMeter0_TrendVector.Top = MeterCircuit(0).top + LeftOfCircuit
+                    .lblMeter0_TrendVector.Top = MeterCircuit(0).top + 70
                     .lblMeter0_TrendVector.Left = MeterCircuit(0).left - CInt(.lblMeter0_TrendVector.Width / 2)
                     .lblMeter0_TrendVector.ForeColor = Col_Meter_TrendVector
                     .lblMeter0_TrendVector.Text = "---"
@@ -1634,7 +1630,7 @@ Module Module1
                     .lblTempUnits.ForeColor = Col_Meter_Units
                     .lblTempUnits.Text = MeterCircuit(1).MeterUnits
 
-                    .lblMeter1_TrendVector.Top = MeterCircuit(1).top + LeftOfCircuit
+                    .lblMeter1_TrendVector.Top = MeterCircuit(1).top + 70
                     .lblMeter1_TrendVector.Left = MeterCircuit(1).left - CInt(.lblMeter1_TrendVector.Width / 2)
                     .lblMeter1_TrendVector.ForeColor = Col_Meter_TrendVector
                     .lblMeter1_TrendVector.Text = "---"
