@@ -1,5 +1,4 @@
 Option Explicit On 
-Imports Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.PowerPacks
 Public Class clsMeter
     Public Sub New(ByVal theForm As System.Windows.Forms.Control, ByVal X As Integer, ByVal Y As Integer, ByVal intType As Integer)

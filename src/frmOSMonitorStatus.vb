@@ -5,7 +5,7 @@ Public Class frmOSMonitorStatus
     End Sub
 
     Public Sub display_general()
-        Dim sTemp, sOverallStatus As String
+        Dim sSeverity, sOverallStatus As String
         Dim i As Integer
         ' -------------------------------------------------------------------------------------------
         rtbOverallStatus.Clear()
@@ -14,21 +14,21 @@ Public Class frmOSMonitorStatus
         ' Severity -1 to 2 maps to a word; any other value shows asterisks instead of failing.
         Select Case myPerformance.monitor_highest_severity
             Case -1
-                sTemp = "Unknown"
+                sSeverity = "Unknown"
             Case 0
-                sTemp = "Normal"
+                sSeverity = "Normal"
             Case 1
-                sTemp = "Warning"
+                sSeverity = "Warning"
             Case 2
-                sTemp = "Error"
+                sSeverity = "Error"
             Case Else
-                sTemp = "*******"
+                sSeverity = "*******"
         End Select
 
         sOverallStatus = "Overview of monitoring stationname '" & StationInfo.StationCode & "'"
         rtbOverallStatus.AppendText(sOverallStatus & vbNewLine & _
         "ProfileName=" & myPerformance.ProfileName & " Version " & myPerformance.ProfileVersion & vbNewLine & _
-            i & " monitors, highest severity = " & sTemp)
+            i & " monitors, highest severity = " & sSeverity)
 
     End Sub
 
